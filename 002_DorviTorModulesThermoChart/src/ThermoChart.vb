@@ -116,7 +116,11 @@ Public Class Thermometer
         ''--- Save File
         If System.IO.File.Exists(poInfo.Filename) Then System.IO.File.Delete(poInfo.Filename)
 
-        moImage.Save(poInfo.Filename, ImageFormat.Png)
+        ' Written through a managed stream, so Mono maps a path with backslashes as the rest of
+        ' the module's file handling does.
+        Using oFile As New System.IO.FileStream(poInfo.Filename, System.IO.FileMode.Create)
+            moImage.Save(oFile, ImageFormat.Png)
+        End Using
 
         moG.Dispose()
         moImage.Dispose()

@@ -295,6 +295,12 @@ Partial Class ThermoChartSettings
 
     Private Sub PurgeChartImages()
 
+        ' Deletes every chart of this module in the view's Charts folder, named
+        ' TC_t<TabModuleId>m<ModuleId>c..., so the view draws anew.
+        Dim sChartsDir As String = Server.MapPath(TemplateSourceDirectory & "/Charts")
+        For Each sFileName As String In System.IO.Directory.GetFiles(sChartsDir, "TC_t" & TabModuleId.ToString & "m" & ModuleId.ToString & "c*.png")
+            System.IO.File.Delete(sFileName)
+        Next
 
     End Sub
 

@@ -88,7 +88,6 @@ Public Class ThermoChartView
                             oInfo.CurrentValue = Val(oSubstitutionValues.Item(sParmName))
                             Exit For
                         End If
-                        Exit Sub
                     Next
                     BuildCharts(oInfo)
             End Select
