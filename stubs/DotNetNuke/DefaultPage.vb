@@ -82,6 +82,12 @@ Namespace DotNetNuke.Framework
             lblResult.Text = "Imported into module " & iModuleId
         End Sub
 
+        ' Mono's writer indents the line after a text area's opening tag, which would add tabs to
+        ' the area's text on every post; this page writes without indenting.
+        Protected Overrides Function CreateHtmlTextWriter(ByVal tw As IO.TextWriter) As HtmlTextWriter
+            Return New HtmlTextWriter(tw, String.Empty)
+        End Function
+
         Private Function BusinessController() As IPortable
             Return CType(Activator.CreateInstance(Type.GetType(oManifest.SelectSingleNode("//businessControllerClass").InnerText, True)), IPortable)
         End Function
