@@ -15,6 +15,8 @@ Public Class SiteFixture
     Public ReadOnly Root As String
     Public ReadOnly SiteDir As String = Path.Combine(Path.GetTempPath(), "thermochart-site-" & Guid.NewGuid.ToString("N"))
     Public ReadOnly BaseUrl As String
+    ' The SQL Server stand-in that the site's SiteSqlServer connection string names.
+    Public ReadOnly ConnectionString As String
     Private ReadOnly oServer As Process
     Private ReadOnly oClient As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.Timeout = TimeSpan.FromMinutes(2)}
 
@@ -28,6 +30,9 @@ Public Class SiteFixture
         Dim oStart As New ProcessStartInfo("bash", Path.Combine(Root, "stubs", "start")) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         oStart.EnvironmentVariables("PORT") = iPort.ToString
         oStart.EnvironmentVariables("SITE_DIR") = SiteDir
+        Dim iSqlPort As Integer = FreePort()
+        oStart.EnvironmentVariables("SQL_PORT") = iSqlPort.ToString
+        ConnectionString = "Server=127.0.0.1," & iSqlPort & ";Database=ThermoChart;User ID=sa;Password=stand-in"
         ' The build inside the start command is its own, not the test run's.
         For Each sName As String In New ArrayList(oStart.EnvironmentVariables.Keys)
             If sName.StartsWith("MSBUILD", StringComparison.OrdinalIgnoreCase) OrElse sName.StartsWith("VSTEST", StringComparison.OrdinalIgnoreCase) Then oStart.EnvironmentVariables.Remove(sName)
@@ -69,6 +74,19 @@ Public Class SiteFixture
 
     Public Function GetPage(ByVal psUrl As String) As String
         Return Send(psUrl).Content.ReadAsStringAsync.Result
+    End Function
+
+    Public Function View(ByVal piModuleId As Integer, Optional ByVal psQuery As String = "") As String
+        Return GetPage("/Default.aspx?tabid=1&mid=" & piModuleId & psQuery)
+    End Function
+
+    Public Shared Function ChartUrl(ByVal psPage As String) As String
+        Return WebUtility.HtmlDecode(Regex.Match(psPage, "id=""ModuleContent_imgThermometer"" src=""([^""]+)""").Groups(1).Value)
+    End Function
+
+    ' The text of one of the view's panels, or of its command box.
+    Public Shared Function Panel(ByVal psPage As String, ByVal psName As String) As String
+        Return WebUtility.HtmlDecode(Regex.Match(psPage, "id=""ModuleContent_" & psName & """>\s*(.*?)\s*</(div|textarea)>", RegexOptions.Singleline).Groups(1).Value)
     End Function
 
     Public Function GetImage(ByVal psUrl As String) As Drawing.Bitmap

@@ -13,21 +13,9 @@ Public Class SiteTests
         oSite = poSite
     End Sub
 
-    Private Function View(ByVal piModuleId As Integer, Optional ByVal psQuery As String = "") As String
-        Return oSite.GetPage("/Default.aspx?tabid=1&mid=" & piModuleId & psQuery)
-    End Function
-
-    Private Shared Function ChartUrl(ByVal psPage As String) As String
-        Return WebUtility.HtmlDecode(Regex.Match(psPage, "id=""ModuleContent_imgThermometer"" src=""([^""]+)""").Groups(1).Value)
-    End Function
-
-    Private Shared Function Panel(ByVal psPage As String, ByVal psName As String) As String
-        Return Regex.Match(psPage, "id=""ModuleContent_" & psName & """>\s*(.*?)\s*</div>", RegexOptions.Singleline).Groups(1).Value
-    End Function
-
     ' The page's chart, fetched before the next view of the module purges it.
     Private Function Chart(ByVal psPage As String) As Bitmap
-        Return oSite.GetImage(ChartUrl(psPage))
+        Return oSite.GetImage(SiteFixture.ChartUrl(psPage))
     End Function
 
     ' The first row, from the top, where the centre line of a red chart 240 wide is red.
@@ -41,14 +29,14 @@ Public Class SiteTests
 
     <Fact>
     Public Sub NewModule_ShowsTheIncompleteMessageAndNoChart()
-        Dim sPage As String = View(11)
+        Dim sPage As String = oSite.View(11)
         Assert.Contains("Selection criteria incomplete - Please edit ThermoChart Setting to complete", sPage)
         Assert.DoesNotContain("imgThermometer", sPage)
     End Sub
 
     <Fact>
     Public Sub Actions_LinkToTheSettingsPage()
-        Dim oLink As Match = Regex.Match(View(12), "<a href=""([^""]+)"">Add the ThermoChart to your page.</a>")
+        Dim oLink As Match = Regex.Match(oSite.View(12), "<a href=""([^""]+)"">Add the ThermoChart to your page.</a>")
         Assert.True(oLink.Success)
         Assert.Contains("ModuleContent_txtTitle", oSite.GetPage(WebUtility.HtmlDecode(oLink.Groups(1).Value)))
     End Sub
@@ -71,7 +59,7 @@ Public Class SiteTests
         Dim oResponse As Http.HttpResponseMessage = oSite.Configure(14, "txtMinValue", "200")
         Assert.Equal(HttpStatusCode.OK, oResponse.StatusCode)
         Assert.Contains("Minimun Value exceeds Maximum Value", oResponse.Content.ReadAsStringAsync.Result)
-        Assert.Contains("Selection criteria incomplete", View(14))
+        Assert.Contains("Selection criteria incomplete", oSite.View(14))
     End Sub
 
     <Fact>
@@ -83,7 +71,7 @@ Public Class SiteTests
         Dim oCancel As Http.HttpResponseMessage = oSite.PostBack(sUrl, oSite.GetPage(sUrl), "ModuleContent$cmdCancel", New Dictionary(Of String, String) From {{"ModuleContent$txtTitle", "Cancelled"}})
         Assert.Equal(HttpStatusCode.Found, oCancel.StatusCode)
         Assert.Equal("/Default.aspx?tabid=1&mid=15", oCancel.Headers.Location.OriginalString)
-        Assert.Contains("Selection criteria incomplete", View(15))
+        Assert.Contains("Selection criteria incomplete", oSite.View(15))
         Assert.True(File.Exists(sOtherChart))
 
         Dim oUpdate As Http.HttpResponseMessage = oSite.Configure(15, "txtTitle", "Stored")
@@ -91,14 +79,14 @@ Public Class SiteTests
         Assert.Equal("/Default.aspx?tabid=1&mid=15", oUpdate.Headers.Location.OriginalString)
         Assert.False(File.Exists(sOtherChart))
         Assert.Contains("value=""Stored""", oSite.GetPage(sUrl))
-        Assert.NotEmpty(ChartUrl(View(15)))
+        Assert.NotEmpty(SiteFixture.ChartUrl(oSite.View(15)))
     End Sub
 
     <Fact>
     Public Sub View_DrawsTheChartWithHeaderAndFooter_AndDropsItsOlderImages()
         oSite.Configure(17, "txtCurrentValue", "40", "txtMercuryColourSettings", "Red", "txtHeader", "<b>[Value] of [MinValue]-[MaxValue]</b> is [Percent]", "txtFooter", "Footer [Value]")
-        Dim sPage As String = View(17)
-        Dim sUrl As String = ChartUrl(sPage)
+        Dim sPage As String = oSite.View(17)
+        Dim sUrl As String = SiteFixture.ChartUrl(sPage)
         Assert.Matches("^/DesktopModules/ThermoChart\\Charts\\TC_t17m17c0a\d+x[0-9A-F]+_Chart\.png$", sUrl)
         Dim sFile As String = Path.Combine(oSite.ChartsDir, sUrl.Substring(sUrl.LastIndexOf("\") + 1))
         Assert.True(File.Exists(sFile))
@@ -106,10 +94,10 @@ Public Class SiteTests
             Assert.Equal(New Size(240, 400), oImage.Size)
             Assert.InRange(MercuryTop(oImage), 100, 300)
         End Using
-        Assert.StartsWith("<b>40 of 0-100</b> is 40", Panel(sPage, "pnlHeader"))
-        Assert.Equal("Footer 40", Panel(sPage, "pnlFooter"))
+        Assert.StartsWith("<b>40 of 0-100</b> is 40", SiteFixture.Panel(sPage, "pnlHeader"))
+        Assert.Equal("Footer 40", SiteFixture.Panel(sPage, "pnlFooter"))
 
-        Dim sNextUrl As String = ChartUrl(View(17))
+        Dim sNextUrl As String = SiteFixture.ChartUrl(oSite.View(17))
         Assert.NotEqual(sUrl, sNextUrl)
         Assert.False(File.Exists(sFile))
         Assert.True(File.Exists(Path.Combine(oSite.ChartsDir, sNextUrl.Substring(sNextUrl.LastIndexOf("\") + 1))))
@@ -118,14 +106,14 @@ Public Class SiteTests
     <Fact>
     Public Sub QueryString_ChangesWhatIsDrawn()
         oSite.Configure(18, "txtCurrentValue", "50", "txtMercuryColourSettings", "Red", "txtHeader", "[Value] [MinValue]-[MaxValue]")
-        Dim sPlain As String = View(18)
+        Dim sPlain As String = oSite.View(18)
         Dim iPlainTop As Integer = MercuryTop(Chart(sPlain))
-        Dim sQuery As String = View(18, "&MIN=10&MAX=200&CV=150&VT=2")
-        Assert.Equal("50 0-100", Panel(sPlain, "pnlHeader"))
-        Assert.Equal("150.00 10.00-200.00", Panel(sQuery, "pnlHeader"))
+        Dim sQuery As String = oSite.View(18, "&MIN=10&MAX=200&CV=150&VT=2")
+        Assert.Equal("50 0-100", SiteFixture.Panel(sPlain, "pnlHeader"))
+        Assert.Equal("150.00 10.00-200.00", SiteFixture.Panel(sQuery, "pnlHeader"))
         Assert.True(MercuryTop(Chart(sQuery)) < iPlainTop)
         ' A title takes room at the top, so the same value stands lower.
-        Assert.True(MercuryTop(Chart(View(18, "&T=Hello"))) > iPlainTop)
+        Assert.True(MercuryTop(Chart(oSite.View(18, "&T=Hello"))) > iPlainTop)
     End Sub
 
     <Fact>
@@ -137,8 +125,8 @@ Public Class SiteTests
         Dim oImport As Http.HttpResponseMessage = oSite.PostBack(sImportUrl, oSite.GetPage(sImportUrl), "cmdImport", New Dictionary(Of String, String) From {{"txtImport", sXml}}, True)
         Assert.Contains("Imported into module 20", oImport.Content.ReadAsStringAsync.Result)
 
-        Dim sFirst As String = View(19), sSecond As String = View(20)
-        Assert.Equal("<i>64</i>", Panel(sSecond, "pnlHeader"))
+        Dim sFirst As String = oSite.View(19), sSecond As String = oSite.View(20)
+        Assert.Equal("<i>64</i>", SiteFixture.Panel(sSecond, "pnlHeader"))
         Using oFirst As Bitmap = Chart(sFirst), oSecond As Bitmap = Chart(sSecond)
             For x As Integer = 0 To oFirst.Width - 1 Step 3
                 For y As Integer = 0 To oFirst.Height - 1 Step 3
@@ -152,10 +140,10 @@ Public Class SiteTests
     Public Sub ModuleCommunication_DrawsTheChartAtTheRelayedValue()
         oSite.Configure(21, "txtCurrentValue", "10", "txtMercuryColourSettings", "Red", "txtHeader", "[Value]", "txtIMCParameterName", "Parent_Target")
         ' Other selections come along, so some are listed before the one that matches.
-        Dim sPage As String = View(21, "&imc=SGSV_Selections&%5BRegion%5D=North&%5BYear%5D=2026&%5BTarget%5D=75&%5BA%5D=1&%5BB%5D=2&%5BC%5D=3")
-        Assert.StartsWith("75", Panel(sPage, "pnlHeader"))
+        Dim sPage As String = oSite.View(21, "&imc=SGSV_Selections&%5BRegion%5D=North&%5BYear%5D=2026&%5BTarget%5D=75&%5BA%5D=1&%5BB%5D=2&%5BC%5D=3")
+        Assert.StartsWith("75", SiteFixture.Panel(sPage, "pnlHeader"))
         Dim iTop As Integer = MercuryTop(Chart(sPage))
-        Assert.Equal(MercuryTop(Chart(View(21, "&CV=75"))), iTop)
+        Assert.Equal(MercuryTop(Chart(oSite.View(21, "&CV=75"))), iTop)
     End Sub
 
 End Class
