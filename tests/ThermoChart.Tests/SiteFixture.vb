@@ -33,10 +33,6 @@ Public Class SiteFixture
         Dim iSqlPort As Integer = FreePort()
         oStart.EnvironmentVariables("SQL_PORT") = iSqlPort.ToString
         ConnectionString = "Server=127.0.0.1," & iSqlPort & ";Database=ThermoChart;User ID=sa;Password=stand-in"
-        ' The build inside the start command is its own, not the test run's.
-        For Each sName As String In New ArrayList(oStart.EnvironmentVariables.Keys)
-            If sName.StartsWith("MSBUILD", StringComparison.OrdinalIgnoreCase) OrElse sName.StartsWith("VSTEST", StringComparison.OrdinalIgnoreCase) Then oStart.EnvironmentVariables.Remove(sName)
-        Next
         oServer = Process.Start(oStart)
         oServer.BeginOutputReadLine()
         oServer.BeginErrorReadLine()
