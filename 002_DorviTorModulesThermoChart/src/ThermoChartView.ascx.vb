@@ -98,6 +98,12 @@ Public Class ThermoChartView
     Public Sub BuildCharts(ByVal poInfo As ThermoChartInfo)
         Dim sHTML As String
         Dim sString As String
+        ' A module communication and Load may both build in one request: each build replaces
+        ' the header, footer, matrix and messages of the one before.
+        pnlHeader.Controls.Clear()
+        pnlFooter.Controls.Clear()
+        pnlMatrix.Controls.Clear()
+        lblMessage.Text = String.Empty
         ' Sets sChartsSubDir, which PurgeChartImages and BuildChart both depend on.
         DetermineChartSubDir()
         ' Delete current Charts
@@ -594,7 +600,7 @@ Public Class ThermoChartView
     Private Sub AddMessage(ByVal psText As String)
         pnlMessage.Visible = True
         lblMessage.Visible = True
-        ' Messages build up during the request, separated by line breaks.
+        ' Messages build up during the build, separated by line breaks.
         If lblMessage.Text.Length > 0 Then lblMessage.Text &= "<br>"
         lblMessage.Text &= psText
     End Sub

@@ -88,8 +88,15 @@ Public Class SqlSiteTests
             Assert.True(File.Exists(Path.Combine(oSite.ChartsDir, oImages(i).Groups(1).Value.Substring(oImages(i).Groups(1).Value.LastIndexOf("\") + 1))))
         Next
 
+        ' A relayed communication builds the matrix a second time in the same request.
         ConfigureSql(38, "SELECT * FROM Matrix ORDER BY Id", "txtMatrixColumns", "2", "txtMatrixRows", "3")
-        Assert.Equal(3, Regex.Matches(oSite.View(38), "alt=""Chart \d""").Count)
+        Dim oTables As MatchCollection = Regex.Matches(oSite.View(38, "&imc=SGSV_Selections&%5BRegion%5D=A"), "<table class=""ThermoChartMatrix"">.*?</table>", RegexOptions.Singleline)
+        Assert.Equal(1, oTables.Count)
+        oImages = Regex.Matches(oTables(0).Value, "<img src=""([^""]+)"" alt=""Chart \d""")
+        Assert.Equal(3, oImages.Count)
+        For Each oImage As Match In oImages
+            Assert.Equal(Net.HttpStatusCode.OK, oSite.Send(oImage.Groups(1).Value).StatusCode)
+        Next
     End Sub
 
     <Fact>
@@ -114,8 +121,8 @@ Public Class SqlSiteTests
 
         Funds("Regions", New Object() {"North", "N", 0, 100, 66}, New Object() {"South", "S", 0, 100, 11})
         ConfigureSql(43, "SELECT CurrentValue FROM Regions WHERE Region = '[Parent_Region]'", "txtIMCParameterName", "Parent_Region")
-        Assert.StartsWith("66 of 100", SiteFixture.Panel(oSite.View(43, "&imc=SGSV_Selections&%5BRegion%5D=North"), "pnlHeader"))
-        Assert.StartsWith("11 of 100", SiteFixture.Panel(oSite.View(43, "&imc=SGSV_Selections&%5BRegion%5D=South"), "pnlHeader"))
+        Assert.Equal("66 of 100", SiteFixture.Panel(oSite.View(43, "&imc=SGSV_Selections&%5BRegion%5D=North"), "pnlHeader"))
+        Assert.Equal("11 of 100", SiteFixture.Panel(oSite.View(43, "&imc=SGSV_Selections&%5BRegion%5D=South"), "pnlHeader"))
     End Sub
 
 End Class
