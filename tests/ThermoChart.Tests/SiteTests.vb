@@ -112,6 +112,8 @@ Public Class SiteTests
         Assert.Equal("50 0-100", SiteFixture.Panel(sPlain, "pnlHeader"))
         Assert.Equal("150.00 10.00-200.00", SiteFixture.Panel(sQuery, "pnlHeader"))
         Assert.True(MercuryTop(Chart(sQuery)) < iPlainTop)
+        ' The page runs in the portal's culture, en-US.
+        Assert.Equal("$150.00 $10.00-$200.00", SiteFixture.Panel(oSite.View(18, "&MIN=10&MAX=200&CV=150&VT=1"), "pnlHeader"))
         ' A title takes room at the top, so the same value stands lower.
         Assert.True(MercuryTop(Chart(oSite.View(18, "&T=Hello"))) > iPlainTop)
     End Sub
