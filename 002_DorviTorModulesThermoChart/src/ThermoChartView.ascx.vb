@@ -99,11 +99,12 @@ Public Class ThermoChartView
         Dim sHTML As String
         Dim sString As String
         ' A module communication and Load may both build in one request: each build replaces
-        ' the header, footer, matrix and messages of the one before.
+        ' the header, footer, matrix, messages and command box of the one before.
         pnlHeader.Controls.Clear()
         pnlFooter.Controls.Clear()
         pnlMatrix.Controls.Clear()
         lblMessage.Text = String.Empty
+        txtCommand.Text = String.Empty
         ' Sets sChartsSubDir, which PurgeChartImages and BuildChart both depend on.
         DetermineChartSubDir()
         ' Delete current Charts

@@ -140,12 +140,17 @@ Public Class SiteTests
 
     <Fact>
     Public Sub ModuleCommunication_DrawsTheChartAtTheRelayedValue()
-        oSite.Configure(21, "txtCurrentValue", "10", "txtMercuryColourSettings", "Red", "txtHeader", "[Value]", "txtIMCParameterName", "Parent_Target")
+        oSite.Configure(21, "txtCurrentValue", "10", "txtMercuryColourSettings", "Red", "txtHeader", "[Value]", "txtIMCParameterName", "Parent_Target", "chkShowSQLCommand", "on")
         ' Other selections come along, so some are listed before the one that matches.
         Dim sPage As String = oSite.View(21, "&imc=SGSV_Selections&%5BRegion%5D=North&%5BYear%5D=2026&%5BTarget%5D=75&%5BA%5D=1&%5BB%5D=2&%5BC%5D=3")
         Assert.Equal("75", SiteFixture.Panel(sPage, "pnlHeader"))
         Dim iTop As Integer = MercuryTop(Chart(sPage))
         Assert.Equal(MercuryTop(Chart(oSite.View(21, "&CV=75"))), iTop)
+        ' With SQL off, nothing else empties the command box: the communication's build and
+        ' Load's build must not both list the substitutions.
+        Dim sCommand As String = SiteFixture.Panel(sPage, "txtCommand")
+        Assert.Single(Regex.Matches(sCommand, "Parameter Substitutions:"))
+        Assert.Contains("[Parent_Target] = 75", sCommand)
     End Sub
 
 End Class
