@@ -785,8 +785,8 @@ Public Class ThermoChartInfo
 				dValue = dCurrentValue - dMinValue
 			End If
 
-			' Calculate the percent
-			dPercent = (dValue) / (dMaxValue - dMinValue)
+			' Calculate the percent. An empty range, Min equal to Max, leaves it at 0.
+			If dMaxValue <> dMinValue Then dPercent = (dValue) / (dMaxValue - dMinValue)
 
 			' Check for problems of Range (which should never happen)
 			If dPercent < 0 Then dPercent = 0
@@ -838,7 +838,8 @@ Public Class ThermoChartInfo
                             sValue = ex.Message
                         End Try
                     Else
-                        sValue = String.Format("{0:d}", dValue)
+                        ' A whole number: "d" would throw, as it takes integer types only.
+                        sValue = String.Format("{0:0}", dValue)
                     End If
                 Case 1 ' Currency
                     ' Two decimals, a leading zero, parentheses for negatives and digit grouping,
@@ -927,8 +928,8 @@ Public Class ThermoChartInfo
 
 		' Read Integers
 		' -------------
-		iHeight = Val(GetSettings("Height"))
-		iWidth = Val(GetSettings("Width"))
+		iHeight = Val(GetSettings("Height", "400"))
+		iWidth = Val(GetSettings("Width", "240"))
 		iBarHeight = Val(GetSettings("BarHeight"))
 		iBarWidth = Val(GetSettings("BarWidth"))
 
@@ -943,7 +944,7 @@ Public Class ThermoChartInfo
 		eScaleLocation = System.Enum.Parse(GetType(ScaleLocationType), GetSettings("ScaleLocation", "Left"))
 		eValueFormat = System.Enum.Parse(GetType(ValueFormatType), GetSettings("ValueFormatType", "Integer"))
 
-		sValueFormatString = GetSettings("ValueFormat", "{0:d}")
+		sValueFormatString = GetSettings("ValueFormat", "{0:0}")
 		sScaleFormatString = GetSettings("ScaleFormat")
 
 		sHeader = GetSettings("Header")

@@ -47,11 +47,16 @@ Public Class ThermoChartInfoTests
     End Sub
 
     <Fact>
-    Public Sub Load_OfAModuleWithNothingStored_IsNewChart()
+    Public Sub Load_OfAModuleWithNothingStored_IsNewChartWithTheDefaults()
         Dim oInfo As ThermoChartInfo = NewInfo(202)
         oInfo.Load()
         Assert.True(oInfo.IsNewChart)
         Assert.Equal(String.Empty, oInfo.IMCParameterName)
+        Assert.Equal(400, oInfo.Height)
+        Assert.Equal(240, oInfo.Width)
+        ' The settings page shows the default format, so choosing User Defined keeps it.
+        oInfo.ValueFormat = ThermoChartInfo.ValueFormatType.UserDefined
+        Assert.Equal("40", oInfo.ValueToText(40))
     End Sub
 
     <Theory>
@@ -66,11 +71,22 @@ Public Class ThermoChartInfoTests
         Assert.Equal(pdPercent, oInfo.CurrentPercent)
     End Sub
 
+    <Fact>
+    Public Sub CurrentPercent_OfAnEmptyRange_IsZero()
+        Dim oInfo As ThermoChartInfo = NewInfo(210)
+        oInfo.MinValue = 100
+        oInfo.MaxValue = 100
+        oInfo.CurrentValue = 100
+        Assert.Equal(0D, oInfo.CurrentPercent)
+        Assert.StartsWith("100 is 0", oInfo.SubstituteParms("[Value] is [Percent]"))
+    End Sub
+
     <Theory>
     <InlineData(ThermoChartInfo.ValueFormatType.Integer, "", "1234")>
     <InlineData(ThermoChartInfo.ValueFormatType.Decimal, "", "1,234.50")>
     <InlineData(ThermoChartInfo.ValueFormatType.Currency, "", "$1,234.50")>
     <InlineData(ThermoChartInfo.ValueFormatType.UserDefined, "{0:0.0} kg", "1234.5 kg")>
+    <InlineData(ThermoChartInfo.ValueFormatType.UserDefined, "", "1235")>
     Public Sub ValueToText_FollowsTheValueFormat(ByVal peFormat As ThermoChartInfo.ValueFormatType, ByVal psUserFormat As String, ByVal psText As String)
         Dim oInfo As ThermoChartInfo = NewInfo(204)
         oInfo.ValueFormat = peFormat
