@@ -993,9 +993,10 @@ Public Class ThermoChartInfo
         SaveSetting("MinorMarkerWidth", iMinorMarkerWidth.ToString)
         SaveSetting("MarkerMargin", iMarkerMargin.ToString)
 
-		SaveSetting("MinValue", dMinValue.ToString)
-		SaveSetting("MaxValue", dMaxValue.ToString)
-		SaveSetting("CurrentValue", dCurrentValue.ToString)
+		' With a period for the decimal point, as Val reads them in Load, whatever the culture.
+		SaveSetting("MinValue", dMinValue.ToString(Globalization.CultureInfo.InvariantCulture))
+		SaveSetting("MaxValue", dMaxValue.ToString(Globalization.CultureInfo.InvariantCulture))
+		SaveSetting("CurrentValue", dCurrentValue.ToString(Globalization.CultureInfo.InvariantCulture))
 
 		SaveSetting("Height", iHeight.ToString)
 		SaveSetting("Width", iWidth.ToString)

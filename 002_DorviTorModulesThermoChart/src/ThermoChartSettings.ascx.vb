@@ -17,6 +17,8 @@ Partial Class ThermoChartSettings
     Inherits Entities.Modules.PortalModuleBase
 
     Private oInfo As ThermoChartInfo = Nothing
+    ' How LoadFields shows a Decimal: one decimal place at least and up to the 28 it can hold.
+    Private Const sDecimalFormat As String = "0.0###########################"
 
 
     Private Sub Page_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
@@ -120,10 +122,10 @@ Partial Class ThermoChartSettings
         ' set the defaults in the schema if so
         txtTitle.Text = oInfo.Title
         txtTitleFontSettings.Text = oInfo.TitleFontSettingsString
-        ' Shown with one decimal place, so 12.34 appears as 12.3 and is saved as 12.3 unless
-        ' edited.
-        txtMinValue.Text = oInfo.MinValue.ToString("0.0")
-        txtMaxValue.Text = oInfo.MaxValue.ToString("0.0")
+        ' Shown in full and with a period as Val reads it on save, so 12.34 is saved as 12.34
+        ' unless edited.
+        txtMinValue.Text = oInfo.MinValue.ToString(sDecimalFormat, Globalization.CultureInfo.InvariantCulture)
+        txtMaxValue.Text = oInfo.MaxValue.ToString(sDecimalFormat, Globalization.CultureInfo.InvariantCulture)
         txtMajorMarkerCount.Text = oInfo.MajorMarkerCount.ToString
         txtMinorMarkerCount.Text = oInfo.MinorMarkerCount.ToString
         txtMarkerSizes.Text = oInfo.MarkerSizeString
@@ -131,7 +133,7 @@ Partial Class ThermoChartSettings
         txtScaleFormat.Text = oInfo.ScaleFormatString
         chkShowValue.Checked = oInfo.ShowValue
         chkShowValueAsPercent.Checked = oInfo.ShowValueAsPercent
-        txtCurrentValue.Text = oInfo.CurrentValue.ToString("0.0")
+        txtCurrentValue.Text = oInfo.CurrentValue.ToString(sDecimalFormat, Globalization.CultureInfo.InvariantCulture)
         txtValueFontSettings.Text = oInfo.ValueFontSettingsString
         txtValueFormat.Text = oInfo.ValueFormatString
         txtHeight.Text = oInfo.Height.ToString

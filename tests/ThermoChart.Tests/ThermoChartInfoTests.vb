@@ -47,6 +47,25 @@ Public Class ThermoChartInfoTests
     End Sub
 
     <Fact>
+    Public Sub SaveThenLoad_InACommaCulture_KeepsTheFractions()
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+        Try
+            Dim oInfo As ThermoChartInfo = NewInfo(209)
+            oInfo.MinValue = 0.5D
+            oInfo.MaxValue = 250.5D
+            oInfo.CurrentValue = 12.25D
+            oInfo.Save()
+            Dim oLoaded As ThermoChartInfo = NewInfo(209)
+            oLoaded.Load()
+            Assert.Equal(0.5D, oLoaded.MinValue)
+            Assert.Equal(250.5D, oLoaded.MaxValue)
+            Assert.Equal(12.25D, oLoaded.CurrentValue)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Load_OfAModuleWithNothingStored_IsNewChartWithTheDefaults()
         Dim oInfo As ThermoChartInfo = NewInfo(202)
         oInfo.Load()
