@@ -148,7 +148,7 @@ Public Class ThermoChartView
         poInfo.Filename = Context.Server.MapPath(sFileName)
         '     Gather Custom Data using Query
         If poInfo.EnableSQL And Not poInfo.EnableMatrix Then
-            ' Leaves the image URL empty when the query gave no data.
+            ' Leaves the image URL empty when the query gave no data or failed.
             If Not GetSQLValues(poInfo) Then Return String.Empty
         End If
         '     Generate a Bitmap with Drawing Object
@@ -236,6 +236,7 @@ Public Class ThermoChartView
             oData.Dispose()
         Catch ex As Exception
             AddMessage(ex.Message)
+            Return False
         End Try
         Return True
     End Function
@@ -366,18 +367,20 @@ Public Class ThermoChartView
 
         Dim oDataSet As New DataSet
         Try
-            Dim oConnection As New SqlClient.SqlConnection(sConnection)
-            Dim oCommand As New SqlClient.SqlCommand(psSQL, oConnection)
-            If oSqlParameterValues IsNot Nothing Then
-                For Each oEntry As DictionaryEntry In oSqlParameterValues
-                    oCommand.Parameters.AddWithValue(CType(oEntry.Key, String), oEntry.Value)
-                Next
-            End If
-            oCommand.CommandTimeout = iTimeout
-            oConnection.Open()
-            Dim oAdapter As New SqlClient.SqlDataAdapter(oCommand)
-            oAdapter.Fill(oDataSet)
-            oConnection.Close()
+            ' Using closes the connection also when the command throws.
+            Using oConnection As New SqlClient.SqlConnection(sConnection)
+                Dim oCommand As New SqlClient.SqlCommand(psSQL, oConnection)
+                If oSqlParameterValues IsNot Nothing Then
+                    For Each oEntry As DictionaryEntry In oSqlParameterValues
+                        oCommand.Parameters.AddWithValue(CType(oEntry.Key, String), oEntry.Value)
+                    Next
+                End If
+                oCommand.CommandTimeout = iTimeout
+                oConnection.Open()
+                Dim oAdapter As New SqlClient.SqlDataAdapter(oCommand)
+                oAdapter.Fill(oDataSet)
+                oConnection.Close()
+            End Using
         Catch exc As Exception
             ' The message carries the command text, so it appears in the message panel along with
             ' the error.
