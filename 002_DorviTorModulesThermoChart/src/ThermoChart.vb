@@ -98,32 +98,37 @@ Public Class Thermometer
         ' and sets every layout field the later steps read. Outline, then mercury, then text,
         ' so each layer is drawn over the one before.
         Dim moImage As Bitmap = DetermineShape(poInfo, moG)
-        DrawThermometer(poInfo, moG)
-        DrawMercury(poInfo, moG)
+        ' Finally releases the image, its Graphics and the outline pen also when a step throws.
+        Try
+            DrawThermometer(poInfo, moG)
+            DrawMercury(poInfo, moG)
 
-        ''--- Add specified text
-        DisplayTitle(poInfo, moG, poInfo.Title)
+            ''--- Add specified text
+            DisplayTitle(poInfo, moG, poInfo.Title)
 
-        ''--- Display the Scale
-        If poInfo.ScaleLocation <> ThermoChartInfo.ScaleLocationType.None Then
-            DisplayScale(poInfo, moG)
-        End If
+            ''--- Display the Scale
+            If poInfo.ScaleLocation <> ThermoChartInfo.ScaleLocationType.None Then
+                DisplayScale(poInfo, moG)
+            End If
 
-        If poInfo.ShowValue Then
-            DisplayCurrentValue(poInfo, moG)
-        End If
+            If poInfo.ShowValue Then
+                DisplayCurrentValue(poInfo, moG)
+            End If
 
-        ''--- Save File
-        If System.IO.File.Exists(poInfo.Filename) Then System.IO.File.Delete(poInfo.Filename)
+            ''--- Save File
+            If System.IO.File.Exists(poInfo.Filename) Then System.IO.File.Delete(poInfo.Filename)
 
-        ' Written through a managed stream, so Mono maps a path with backslashes as the rest of
-        ' the module's file handling does.
-        Using oFile As New System.IO.FileStream(poInfo.Filename, System.IO.FileMode.Create)
-            moImage.Save(oFile, ImageFormat.Png)
-        End Using
+            ' Written through a managed stream, so Mono maps a path with backslashes as the rest of
+            ' the module's file handling does.
+            Using oFile As New System.IO.FileStream(poInfo.Filename, System.IO.FileMode.Create)
+                moImage.Save(oFile, ImageFormat.Png)
+            End Using
 
-        moG.Dispose()
-        moImage.Dispose()
+        Finally
+            moPen.Dispose()
+            moG.Dispose()
+            moImage.Dispose()
+        End Try
     End Sub
 
     ''----------------------------------------------------------------------------
@@ -157,11 +162,13 @@ Public Class Thermometer
 
         With poG
             ''--- Paint background
-            .FillRectangle(New SolidBrush(poInfo.BackGroundSettings.Color), _
-                           New Rectangle(0, 0, miWidth, miHeight))
+            Using oBackGroundBrush As New SolidBrush(poInfo.BackGroundSettings.Color)
+                .FillRectangle(oBackGroundBrush, New Rectangle(0, 0, miWidth, miHeight))
+            End Using
 
             moPen = New Pen(Color.Black)
             If poInfo.BackGroundSettings.ColourCount > 1 Then
+                moPen.Dispose()
                 moPen = New Pen(poInfo.BackGroundSettings.Color2)
             End If
             '-----------------------------------------------------------------------------
@@ -317,6 +324,7 @@ Public Class Thermometer
                                    iOuterBarBottom + INNERBAR_ARCHEIGHT, _
                                    (iOuterBarRigth - iOuterBarLeft) - 1, _
                                    miBarHeight)
+            currentBrush.Dispose()
         Else
             ' Without a bulb the bar is closed by a top line one pixel above miChartTopY and a
             ' base line just below the scale.
@@ -474,6 +482,7 @@ Public Class Thermometer
 
             oGraphic.FillRectangle(currentBrush, iFillBarX, iFillBarY, iFillBarWidth, iFillBarHeight)
         End If
+        currentBrush.Dispose()
     End Sub
 
     ''----------------------------------------------------------------------------
@@ -583,10 +592,12 @@ Public Class Thermometer
 
                 oGraphic.FillRectangle(oGradientBrush2, iFillBarX, iFillBarY, _
                                        iFillBarWidth, iFillBarHeight)
+                oGradientBrush2.Dispose()
 
                 ''--- Fill above value off in Background Color
                 iFillBarHeight = miValueY - iFillBarY
 
+                currentBrush2.Dispose()
                 currentBrush2 = New SolidBrush(poInfo.BackGroundSettings.Color)
 
                 oGraphic.FillRectangle(currentBrush2, iFillBarX, iFillBarY, _
@@ -612,6 +623,7 @@ Public Class Thermometer
 
                 oGraphic.FillRectangle(oGradientBrush, iFillBarX, iFillBarY, _
                                        iFillBarWidth, iFillBarHeight)
+                oGradientBrush.Dispose()
             End If
         Else
             iFillBarX = iBarX
@@ -627,6 +639,9 @@ Public Class Thermometer
             oGraphic.FillRectangle(currentBrush2, iFillBarX, iFillBarY, _
                                    iFillBarWidth, iFillBarHeight)
         End If
+        ' With one colour both names hold the same brush, and a second Dispose does nothing.
+        currentBrush.Dispose()
+        currentBrush2.Dispose()
 
     End Sub
 
@@ -675,6 +690,8 @@ Public Class Thermometer
         iTextY = miMarginTop
 
         oGraphic.DrawString(sText, currentFont, currentBrush, iTextX, iTextY, StringFormat.GenericTypographic)
+        currentBrush.Dispose()
+        currentFont.Dispose()
     End Sub
 
     ''----------------------------------------------------------------------------
@@ -749,6 +766,8 @@ Public Class Thermometer
                 oGraphic.DrawString(sText, currentFont, currentBrush, _
                                         iTextX, iTextY, StringFormat.GenericTypographic)
         End Select
+        currentBrush.Dispose()
+        currentFont.Dispose()
     End Sub
 
     ''----------------------------------------------------------------------------
@@ -924,6 +943,8 @@ Public Class Thermometer
         iTextY = CInt(iYCenter - oSizeF.Height / 2)
 
         oGraphic.DrawString(sText, currentFont, currentBrush, iTextX, iTextY, StringFormat.GenericTypographic)
+        currentBrush.Dispose()
+        currentFont.Dispose()
 
     End Sub
 
