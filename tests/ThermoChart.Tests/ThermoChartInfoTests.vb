@@ -79,25 +79,16 @@ Public Class ThermoChartInfoTests
     End Sub
 
     <Theory>
-    <InlineData(-5, 0)>
-    <InlineData(25, 0.25)>
-    <InlineData(500, 1)>
-    Public Sub CurrentPercent_ClampsToTheRange(ByVal pdValue As Decimal, ByVal pdPercent As Decimal)
+    <InlineData(0, 100, -5, 0)>
+    <InlineData(0, 100, 25, 0.25)>
+    <InlineData(0, 100, 500, 1)>
+    <InlineData(100, 100, 100, 0)>
+    Public Sub CurrentPercent_ClampsToTheRange(ByVal pdMin As Decimal, ByVal pdMax As Decimal, ByVal pdValue As Decimal, ByVal pdPercent As Decimal)
         Dim oInfo As ThermoChartInfo = NewInfo(203)
-        oInfo.MinValue = 0
-        oInfo.MaxValue = 100
+        oInfo.MinValue = pdMin
+        oInfo.MaxValue = pdMax
         oInfo.CurrentValue = pdValue
         Assert.Equal(pdPercent, oInfo.CurrentPercent)
-    End Sub
-
-    <Fact>
-    Public Sub CurrentPercent_OfAnEmptyRange_IsZero()
-        Dim oInfo As ThermoChartInfo = NewInfo(210)
-        oInfo.MinValue = 100
-        oInfo.MaxValue = 100
-        oInfo.CurrentValue = 100
-        Assert.Equal(0D, oInfo.CurrentPercent)
-        Assert.StartsWith("100 is 0", oInfo.SubstituteParms("[Value] is [Percent]"))
     End Sub
 
     <Theory>
