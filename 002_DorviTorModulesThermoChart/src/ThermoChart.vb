@@ -781,7 +781,8 @@ Public Class Thermometer
     ''----------------------------------------------------------------------------
     Private Sub DisplayScale(ByVal poInfo As ThermoChartInfo, _
                              ByRef oGraphic As Graphics)
-        If poInfo.ScaleLocation = ThermoChartInfo.ScaleLocationType.None Then
+        ' Without major markers there is no scale either, as a negative count already draws none.
+        If poInfo.ScaleLocation = ThermoChartInfo.ScaleLocationType.None Or poInfo.MajorMarkerCount < 1 Then
             ''->> No scale to show
             Exit Sub
         End If
@@ -821,8 +822,8 @@ Public Class Thermometer
         iScaleTextRight = CInt(miThermoCenter + (miOuterBarWidth / 2) + miMarkerMargin)
 
         ' Pixels per major tick. A bar from 90 to 345 with 5 major ticks gives 51 px, and 4
-        ' minor ticks give 51 / 5 = 10.2 px apart. MajorMarkerCount must be at least 1, since
-        ' zero makes this division throw.
+        ' minor ticks give 51 / 5 = 10.2 px apart. MajorMarkerCount is at least 1 here, as zero
+        ' would make this division throw.
         dTickChange = CDec((miMinValueY - miMaxValueY) / iMajorTicks)
         dMinorTickChange = dTickChange / (iMinorTicks + 1)
 

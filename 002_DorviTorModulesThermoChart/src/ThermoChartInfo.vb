@@ -849,10 +849,9 @@ Public Class ThermoChartInfo
                 Case 2 ' Decimal
                     sValue = FormatNumber(dValue, 2, TriState.True, TriState.True, TriState.True)
                 Case 3 ' Integer
-                    ' Convert.ToInt32 rounds halves to the nearest even number, so 2.5 shows as
-                    ' "2" and 3.5 as "4". A value outside the Int32 range throws
-                    ' OverflowException, which is not caught here.
-                    sValue = CStr(Convert.ToInt32(dValue))
+                    ' Math.Round rounds halves to the nearest even number, so 2.5 shows as "2"
+                    ' and 3.5 as "4", and takes values past the Int32 range too.
+                    sValue = CStr(Math.Round(dValue))
             End Select
             Return sValue
         End If

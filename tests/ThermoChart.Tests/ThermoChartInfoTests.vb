@@ -105,6 +105,11 @@ Public Class ThermoChartInfoTests
     End Sub
 
     <Fact>
+    Public Sub ValueToText_AsInteger_TakesValuesPastTheInt32Range()
+        Assert.Equal("3000000000", NewInfo(204).ValueToText(3000000000D))
+    End Sub
+
+    <Fact>
     Public Sub ValueToText_WithABadFormat_ReturnsTheErrorText()
         Dim oInfo As ThermoChartInfo = NewInfo(205)
         oInfo.ValueFormat = ThermoChartInfo.ValueFormatType.UserDefined

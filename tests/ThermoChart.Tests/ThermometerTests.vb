@@ -48,14 +48,16 @@ Public Class ThermometerTests
     End Sub
 
     <Theory>
-    <InlineData(ThermoChartInfo.ScaleLocationType.None, True)>
-    <InlineData(ThermoChartInfo.ScaleLocationType.Left, True)>
-    <InlineData(ThermoChartInfo.ScaleLocationType.Right, True)>
-    <InlineData(ThermoChartInfo.ScaleLocationType.Left, False)>
-    Public Sub ShowThermometer_DrawsEachScaleLocationAndWithoutBulb(ByVal peScale As ThermoChartInfo.ScaleLocationType, ByVal pbBulb As Boolean)
+    <InlineData(ThermoChartInfo.ScaleLocationType.None, True, 10)>
+    <InlineData(ThermoChartInfo.ScaleLocationType.Left, True, 10)>
+    <InlineData(ThermoChartInfo.ScaleLocationType.Right, True, 10)>
+    <InlineData(ThermoChartInfo.ScaleLocationType.Left, False, 10)>
+    <InlineData(ThermoChartInfo.ScaleLocationType.Left, True, 0)>
+    Public Sub ShowThermometer_DrawsEachScaleLocationAndWithoutBulbOrMarkers(ByVal peScale As ThermoChartInfo.ScaleLocationType, ByVal pbBulb As Boolean, ByVal piMajorMarkers As Integer)
         Dim oInfo As ThermoChartInfo = NewChart(102)
         oInfo.ScaleLocation = peScale
         oInfo.ShowBulb = pbBulb
+        oInfo.MajorMarkerCount = piMajorMarkers
         oInfo.Title = "Funds"
         Try
             Dim oThermometer As New Thermometer
