@@ -810,7 +810,7 @@ Public Class ThermoChartInfo
 
 	Public Function ValueToText(ByVal dValue As Decimal, Optional ByVal psFormat As String = "") As String
 		Dim sValue As String = ""
-        Dim sError As String
+        Dim sFormatted As String
 
         ' A format passed in takes precedence over eValueFormat. A bad format does not throw. The
         ' exception message is returned as the text, here and also for a bad user-defined format
@@ -818,19 +818,18 @@ Public Class ThermoChartInfo
         If psFormat.Length > 0 Then
             ' If a format was passed in, use that
             Try
-                sError = String.Format(psFormat, dValue)
+                sFormatted = String.Format(psFormat, dValue)
             Catch ex As Exception
-                sError = ex.Message
+                sFormatted = ex.Message
             End Try
         Else
             ' Otherwise, use the one inside this class, as defined
             ' via the value type on this object.
 
             Select Case eValueFormat
-                ' The Case numbers follow the declaration order of ValueFormatType, from
-                ' UserDefined 0 to Integer 3. Reordering or inserting enum members changes which
-                ' branch runs. A value outside 0 to 3 matches no Case and returns an empty string.
-                Case 0 ' UserDefined
+                ' A value that is no member of ValueFormatType matches no Case and returns an
+                ' empty string.
+                Case ValueFormatType.UserDefined
                     If sValueFormatString.Length > 0 Then
                         Try
                             sValue = String.Format(sValueFormatString, dValue)
@@ -841,21 +840,21 @@ Public Class ThermoChartInfo
                         ' A whole number: "d" would throw, as it takes integer types only.
                         sValue = String.Format("{0:0}", dValue)
                     End If
-                Case 1 ' Currency
+                Case ValueFormatType.Currency
                     ' Two decimals, a leading zero, parentheses for negatives and digit grouping,
                     ' with the current culture's symbol. Under en-US, -1234.5 becomes
                     ' "($1,234.50)".
                     sValue = FormatCurrency(dValue, 2, TriState.True, TriState.True, TriState.True)
-                Case 2 ' Decimal
+                Case ValueFormatType.Decimal
                     sValue = FormatNumber(dValue, 2, TriState.True, TriState.True, TriState.True)
-                Case 3 ' Integer
+                Case ValueFormatType.Integer
                     ' Math.Round rounds halves to the nearest even number, so 2.5 shows as "2"
                     ' and 3.5 as "4", and takes values past the Int32 range too.
                     sValue = CStr(Math.Round(dValue))
             End Select
             Return sValue
         End If
-        Return sError
+        Return sFormatted
     End Function
 
 	''' <summary>
@@ -1046,9 +1045,9 @@ Public Class ThermoChartInfo
 			If oModuleSettings.ContainsKey(psSettingName) Then
                 ' A non-string entry makes DirectCast throw, and the Catch below turns that into
                 ' the default.
-                Dim sString As String = DirectCast(oModuleSettings(psSettingName), String)
-				If Not sString Is Nothing Then
-					Return sString
+                Dim sValue As String = DirectCast(oModuleSettings(psSettingName), String)
+				If Not sValue Is Nothing Then
+					Return sValue
 				End If
 			End If
 
