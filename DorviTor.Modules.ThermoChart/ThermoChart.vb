@@ -58,7 +58,7 @@ Public Class Thermometer
     ''' The outer bar is this many pixels wider than the mercury bar.
     ''' </summary>
     Private miOuterBarDiff As Integer = 12
-    Private miOuterBarWidth As Integer = 30
+    Private miOuterBarWidth As Integer = OUTERBAR_WIDTH
     Private miOuterBulbWidth As Integer = OUTERBULB_WIDTH
     ''' <summary>
     ''' The inner bulb is this much narrower than the outer bulb, and the next pair is this much
@@ -92,27 +92,27 @@ Public Class Thermometer
     ''--- Function: This routine handles the initialization of the thermometer chart.
     ''----------------------------------------------------------------------------
     Public Sub ShowThermometer(ByVal poInfo As ThermoChartInfo)
-        Dim moG As Graphics = Nothing
+        Dim oGraphic As Graphics = Nothing
 
         ' DetermineShape must run first: it creates the Graphics through the ByRef argument
         ' and sets every layout field the later steps read. Outline, then mercury, then text,
         ' so each layer is drawn over the one before.
-        Dim moImage As Bitmap = DetermineShape(poInfo, moG)
+        Dim oImage As Bitmap = DetermineShape(poInfo, oGraphic)
         ' Finally releases the image, its Graphics and the outline pen also when a step throws.
         Try
-            DrawThermometer(poInfo, moG)
-            DrawMercury(poInfo, moG)
+            DrawThermometer(poInfo, oGraphic)
+            DrawMercury(poInfo, oGraphic)
 
             ''--- Add specified text
-            DisplayTitle(poInfo, moG, poInfo.Title)
+            DisplayTitle(poInfo, oGraphic, poInfo.Title)
 
             ''--- Display the Scale
             If poInfo.ScaleLocation <> ThermoChartInfo.ScaleLocationType.None Then
-                DisplayScale(poInfo, moG)
+                DisplayScale(poInfo, oGraphic)
             End If
 
             If poInfo.ShowValue Then
-                DisplayCurrentValue(poInfo, moG)
+                DisplayCurrentValue(poInfo, oGraphic)
             End If
 
             ''--- Save File
@@ -121,13 +121,13 @@ Public Class Thermometer
             ' Written through a managed stream, so Mono maps a path with backslashes as the rest of
             ' the module's file handling does.
             Using oFile As New System.IO.FileStream(poInfo.Filename, System.IO.FileMode.Create)
-                moImage.Save(oFile, ImageFormat.Png)
+                oImage.Save(oFile, ImageFormat.Png)
             End Using
 
         Finally
             moPen.Dispose()
-            moG.Dispose()
-            moImage.Dispose()
+            oGraphic.Dispose()
+            oImage.Dispose()
         End Try
     End Sub
 
@@ -157,8 +157,8 @@ Public Class Thermometer
 
         ''--- Create Image and the Graphics object to draw into it.
         ''--- detailed canvass code see: http://www.codeproject.com/KB/aspnet/progbar.aspx
-        Dim moImage As Bitmap = New Bitmap(miWidth, miHeight, PixelFormat.Format24bppRgb)
-        poG = Graphics.FromImage(moImage)
+        Dim oImage As Bitmap = New Bitmap(miWidth, miHeight, PixelFormat.Format24bppRgb)
+        poG = Graphics.FromImage(oImage)
 
         With poG
             ''--- Paint background
@@ -256,7 +256,7 @@ Public Class Thermometer
 
         End With
 
-        Return moImage
+        Return oImage
     End Function
 
     ''----------------------------------------------------------------------------
@@ -269,28 +269,26 @@ Public Class Thermometer
     ''----------------------------------------------------------------------------
     Private Sub DrawThermometer(ByVal poInfo As ThermoChartInfo, _
                                 ByRef oGraphic As Graphics)
-        Dim iBaseY As Integer
         Dim iBaseCenterX As Integer = miThermoCenter
         Dim iOuterBarLeft As Integer
         Dim iOuterBarTop As Integer
         Dim iOuterBarBottom As Integer
-        Dim iOuterBarRigth As Integer
+        Dim iOuterBarRight As Integer
         Dim iInnerBarTop As Integer
 
         '--------------------------------------------------------------------
         ''--- Draw Outer Bar
         iInnerBarTop = miChartTopY
-        iBaseY = miHeight - miMarginBottom
         ''--------------------------------------------
         iOuterBarLeft = CInt(iBaseCenterX - (miOuterBarWidth / 2))
-        iOuterBarRigth = CInt(iBaseCenterX + (miOuterBarWidth / 2))
+        iOuterBarRight = CInt(iBaseCenterX + (miOuterBarWidth / 2))
         iOuterBarTop = iInnerBarTop
         iOuterBarBottom = iInnerBarTop + miOuterBarArchHeightHalf
 
         '--- Left Vertical Line.
         oGraphic.DrawLine(moPen, iOuterBarLeft, iOuterBarBottom, iOuterBarLeft, miMinValueY + 1)
         '--- Right Vertical Line.
-        oGraphic.DrawLine(moPen, iOuterBarRigth, iOuterBarBottom, iOuterBarRigth, miMinValueY + 1)
+        oGraphic.DrawLine(moPen, iOuterBarRight, iOuterBarBottom, iOuterBarRight, miMinValueY + 1)
 
         If poInfo.ShowBulb Then
             '--- Draw the Outer Arch
@@ -322,16 +320,16 @@ Public Class Thermometer
             oGraphic.FillRectangle(currentBrush, _
                                    iOuterBarLeft + 1, _
                                    iOuterBarBottom + INNERBAR_ARCHEIGHT, _
-                                   (iOuterBarRigth - iOuterBarLeft) - 1, _
+                                   (iOuterBarRight - iOuterBarLeft) - 1, _
                                    miBarHeight)
             currentBrush.Dispose()
         Else
             ' Without a bulb the bar is closed by a top line one pixel above miChartTopY and a
             ' base line just below the scale.
-            oGraphic.DrawLine(moPen, iOuterBarLeft, iOuterBarBottom - 1, iOuterBarRigth, iOuterBarBottom - 1)
+            oGraphic.DrawLine(moPen, iOuterBarLeft, iOuterBarBottom - 1, iOuterBarRight, iOuterBarBottom - 1)
 
             '--- Base Line.
-            oGraphic.DrawLine(moPen, iOuterBarLeft, miMinValueY + 1, iOuterBarRigth, miMinValueY + 1)
+            oGraphic.DrawLine(moPen, iOuterBarLeft, miMinValueY + 1, iOuterBarRight, miMinValueY + 1)
         End If
     End Sub
 
@@ -418,9 +416,6 @@ Public Class Thermometer
 
         ''--- Draw Bar
         Dim iBarX As Integer = CInt(iBaseCenterX - (miBarWidth / 2))
-        Dim iBarRight As Integer = CInt(iBaseCenterX + (miBarWidth / 2))
-        Dim iBarY As Integer = iY0
-        Dim iArchTop As Integer = CInt(iY0 + (miInnerBarArchHeight / 2))
 
         ''--- Draw Bulb
         iBulbX = CInt(iBaseCenterX - (miInnerBulbWidth / 2))
@@ -517,9 +512,6 @@ Public Class Thermometer
 
         ''--- Draw Bar
         Dim iBarX As Integer = CInt(iBaseCenterX - (miBarWidth / 2))
-        Dim iBarRight As Integer = CInt(iBaseCenterX + (miBarWidth / 2))
-        Dim iBarY As Integer = iY0
-        Dim iArchTop As Integer = CInt(iY0 + (miInnerBarArchHeight / 2))
 
         ''--- Draw Bulb
         iBulbX = CInt(iBaseCenterX - (miInnerBulbWidth / 2))
@@ -839,9 +831,9 @@ Public Class Thermometer
         Dim iLoop As Integer
 
         '----------------------------------------------------------------------------------------------------------
-        Dim currentBrush As Pen = moPen
+        Dim currentPen As Pen = moPen
         If poInfo.BackGroundSettings.ColourCount > 2 Then
-            currentBrush = New Pen(poInfo.BackGroundSettings.Color3)
+            currentPen = New Pen(poInfo.BackGroundSettings.Color3)
         End If
         '----------------------------------------------------------------------------------------------------------
         '________________________________________________________________________________________________________
@@ -868,7 +860,7 @@ Public Class Thermometer
                     '________________________________________________________________________________________________________
                     If iLoop < iMajorTicks Then
                         For iMinorLoop = 1 To iMinorTicks
-                            oGraphic.DrawLine(currentBrush, _
+                            oGraphic.DrawLine(currentPen, _
                                               iMinorScaleTickLeft, _
                                               System.Convert.ToSingle(iCurrY + (dMinorTickChange * iMinorLoop)), _
                                               iScaleTextLeft, _
@@ -889,7 +881,7 @@ Public Class Thermometer
 
                     If iLoop < iMajorTicks Then
                         For iMinorLoop = 1 To iMinorTicks
-                            oGraphic.DrawLine(currentBrush, _
+                            oGraphic.DrawLine(currentPen, _
                                               iScaleTextRight, _
                                               System.Convert.ToSingle(iCurrY + (dMinorTickChange * iMinorLoop)), _
                                               iMinorScaleTickRight, _
