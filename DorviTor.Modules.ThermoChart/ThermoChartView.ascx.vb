@@ -47,7 +47,7 @@ Public Class ThermoChartView
         ' communication.
         oInfo = New ThermoChartInfo(Me)
         oInfo.Load()
-        ' Created here so AddParentValues, SubStituteParmValues and DisplaySubstitution always
+        ' Created here so AddParentValues, SubstituteParmValues and DisplaySubstitution always
         ' find a table.
         oSubstitutionValues = New Hashtable
     End Sub
@@ -97,7 +97,7 @@ Public Class ThermoChartView
 
     Public Sub BuildCharts(ByVal poInfo As ThermoChartInfo)
         Dim sHTML As String
-        Dim sString As String
+        Dim sFooterHTML As String
         ' A module communication and Load may both build in one request: each build replaces
         ' the header, footer, matrix, messages and command box of the one before.
         pnlHeader.Controls.Clear()
@@ -132,8 +132,8 @@ Public Class ThermoChartView
             pnlHeader.Visible = True
         End If
         If poInfo.Footer.Length > 0 Then
-            sString = poInfo.SubstituteParms(poInfo.Footer)
-            pnlFooter.Controls.Add(New System.Web.UI.LiteralControl(sString))
+            sFooterHTML = poInfo.SubstituteParms(poInfo.Footer)
+            pnlFooter.Controls.Add(New System.Web.UI.LiteralControl(sFooterHTML))
             pnlFooter.Visible = True
         End If
     End Sub
@@ -160,13 +160,13 @@ Public Class ThermoChartView
 
     Private Function BuildChartMatrix(ByVal poInfo As ThermoChartInfo) As System.Web.UI.Control
         Dim oChartMatrix As New Table
-        Dim oTableRow As Object = New TableRow
+        Dim oTableRow As New TableRow
         Dim iRowCount As Integer = 0
         Dim iColumnCount As Integer = 0
         Dim iChartCount As Integer = 0
         Dim sMessage As String
         Dim oImage As System.Web.UI.HtmlControls.HtmlImage
-        Dim oCell As Object
+        Dim oCell As TableCell
         Try
             Dim oData As DataTable = GetData(poInfo, ApplySubstitutions(poInfo.SQLCommand))
             ' GetData throws rather than returning Nothing, so errors reach the Catch below.
@@ -209,11 +209,11 @@ Public Class ThermoChartView
                 ' Matrix charts are numbered from 1. The single chart uses 0.
                 oImage.Src = BuildChart(poInfo, iChartCount)
                 oImage.Alt = "Chart " & iChartCount.ToString
-                oCell.controls.Add(oImage)
-                oTableRow.controls.add(oCell)
+                oCell.Controls.Add(oImage)
+                oTableRow.Controls.Add(oCell)
             Next
             ' Adds the last row, even if it is only partly filled.
-            If oTableRow.controls.count > 0 Then oChartMatrix.Controls.Add(oTableRow)
+            If oTableRow.Controls.Count > 0 Then oChartMatrix.Controls.Add(oTableRow)
 
         Catch ex As Exception
             ' On error the message is shown and whatever table was built so far is still returned.
@@ -294,10 +294,10 @@ Public Class ThermoChartView
         sText = Replace(sText, "[CRLF]", vbCrLf, , , CompareMethod.Text)
 
         ' Cycle through Parms set by communication
-        sText = SubStituteParmValues(sText)
+        sText = SubstituteParmValues(sText)
         Return sText
     End Function
-    Private Function SubStituteParmValues(ByVal psText As String) As String
+    Private Function SubstituteParmValues(ByVal psText As String) As String
         'No substitutions right bail
         If psText.IndexOf("[") < 0 Then Return psText
         If oSubstitutionValues.Count = 0 Then Return psText
@@ -305,19 +305,19 @@ Public Class ThermoChartView
         If oSqlParameterValues Is Nothing Then oSqlParameterValues = New Hashtable
         Dim oParms As IDictionaryEnumerator = oSubstitutionValues.GetEnumerator
         While oParms.MoveNext
-            Dim oKey As String = CType(oParms.Key, String)
-            Dim oValue As String = CType(oParms.Value, String)
-            If InStr(psText, oKey, CompareMethod.Text) > 0 Then
+            Dim sKey As String = CType(oParms.Key, String)
+            Dim sValue As String = CType(oParms.Value, String)
+            If InStr(psText, sKey, CompareMethod.Text) > 0 Then
                 ' Names are numbered in order of binding: @SubstitutionValue0,
                 ' @SubstitutionValue1, and so on.
                 Dim sParmName As String = "@SubstitutionValue" & oSqlParameterValues.Count.ToString
                 ' The quoted form is replaced first. This turns '[Parent_X]' into a bare parameter
                 ' instead of a string literal holding the parameter name.
-                psText = Replace(psText, "'" & oKey & "'", sParmName, , , CompareMethod.Text)
-                psText = Replace(psText, oKey, sParmName, , , CompareMethod.Text)
+                psText = Replace(psText, "'" & sKey & "'", sParmName, , , CompareMethod.Text)
+                psText = Replace(psText, sKey, sParmName, , , CompareMethod.Text)
                 ' Nothing is stored as an empty string.
-                If oValue Is Nothing Then oValue = String.Empty
-                oSqlParameterValues(sParmName) = oValue
+                If sValue Is Nothing Then sValue = String.Empty
+                oSqlParameterValues(sParmName) = sValue
             End If
         End While
 
@@ -360,9 +360,7 @@ Public Class ThermoChartView
         Dim sConnection As String = ResolveConnectionString(poInfo.ConnectionString)
         ' Bail if there is an Error - Message is display inside of control by GetData
         If sConnection.StartsWith("ERROR:") Then
-            Dim sMessage As String = sConnection
-            psSQL = String.Empty
-            Throw New Exception(sMessage)
+            Throw New Exception(sConnection)
         End If
 
         Dim oDataSet As New DataSet
@@ -522,7 +520,7 @@ Public Class ThermoChartView
             ' URL. For example, 12:00:00 is 43,200,000 ms, which gives "x2932E00". It is skipped
             ' when the extension starts with "*", so purge and lookup filters stay wildcards.
             Dim lTemp As Long = DateAndTime.Now.Subtract(Date.Today).TotalMilliseconds
-            sFileName &= "x" & Hex(CType(lTemp, Long))
+            sFileName &= "x" & Hex(lTemp)
         End If
         Return sFileName & psExtension
     End Function
@@ -530,7 +528,6 @@ Public Class ThermoChartView
     Public Sub PurgeChartImages()
         Dim aFiles As String()
         Dim sFileName As String
-        Dim sRelativeDir As String = String.Empty
         Dim sFullDir As String
         ' Capture relative and full directory
         sFileName = DetermineFileName("*.png", 0, False, False, True)
@@ -590,7 +587,7 @@ Public Class ThermoChartView
         While oEnumerator.MoveNext
             ' Parent keys are renamed, for example "[Region]" becomes "[Parent_Region]". The first
             ' value for a name is kept and later duplicates are ignored.
-            sName = oEnumerator.Key().replace("[", "[Parent_")
+            sName = oEnumerator.Key().Replace("[", "[Parent_")
             sValue = CType(oEnumerator.Value, String)
             If oSubstitutionValues.ContainsKey(sName) = False Then
                 oSubstitutionValues.Add(sName, sValue)
