@@ -130,15 +130,15 @@ Public Class ColourSettings
             If sColorString.Contains(":") Then
                 ' Parts past the third are ignored. Empty parts still count, so "Red:" gives
                 ' ColourCount 2 with Colour2 empty and Color2 White.
-                Dim asSorted() As String = sColorString.Split(":")
-                If asSorted.Length > 0 Then
-                    Colour = asSorted(0).Trim
+                Dim asColours() As String = sColorString.Split(":")
+                If asColours.Length > 0 Then
+                    Colour = asColours(0).Trim
                     iColourCount = 1
-                    If asSorted.Length > 1 Then
-                        Colour2 = asSorted(1).Trim
+                    If asColours.Length > 1 Then
+                        Colour2 = asColours(1).Trim
                         iColourCount = 2
-                        If asSorted.Length > 2 Then
-                            Colour3 = asSorted(2).Trim
+                        If asColours.Length > 2 Then
+                            Colour3 = asColours(2).Trim
                             iColourCount = 3
                         End If
                     End If

@@ -176,17 +176,17 @@ Public Class FontSettings
             ' An empty colour field keeps Black and a count of 1.
             If asParsedSettings(2).Length > 0 Then
                 If asParsedSettings(2).Contains(":") Then
-                    Dim asSorted() As String = asParsedSettings(2).Split(":")
-                    If asSorted.Length > 0 Then
-                        FontColor = asSorted(0).Trim
+                    Dim asColors() As String = asParsedSettings(2).Split(":")
+                    If asColors.Length > 0 Then
+                        FontColor = asColors(0).Trim
                         iFontColorCount = 1
-                        If asSorted.Length > 1 Then
-                            FontColor2 = asSorted(1).Trim
+                        If asColors.Length > 1 Then
+                            FontColor2 = asColors(1).Trim
                             ' Empty parts still count, so "Red:" gives FontColorCount 2 with the
                             ' second colour White. Parts past the third are ignored.
                             iFontColorCount = 2
-                            If asSorted.Length > 2 Then
-                                FontColor3 = asSorted(2).Trim
+                            If asColors.Length > 2 Then
+                                FontColor3 = asColors(2).Trim
                                 iFontColorCount = 3
                             End If
                         End If

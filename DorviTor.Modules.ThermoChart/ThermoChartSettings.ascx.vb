@@ -138,7 +138,7 @@ Partial Class ThermoChartSettings
         txtValueFormat.Text = oInfo.ValueFormatString
         txtHeight.Text = oInfo.Height.ToString
         txtWidth.Text = oInfo.Width.ToString
-        txtMarginSizes.Text = oInfo.MarginSizeString.ToString
+        txtMarginSizes.Text = oInfo.MarginSizeString
         txtShaftWidth.Text = oInfo.BarWidth.ToString
         txtCenterLineAdjust.Text = oInfo.CenterLineAdjust.ToString
         chkShowRoundedTip.Checked = oInfo.ShowRoundedTip
